@@ -83,6 +83,10 @@ Public Class CtlProcMonitor
                 End If
             End With
             m_Proc = Process.Start(m_ProcSInfo)
+            ' Under Mono the new process takes its file's name only once it has exec'd: wait for it.
+            Do Until m_Proc.HasExited OrElse Process.GetProcessesByName(m_ProcName).Length > 0
+                Thread.Sleep(10)
+            Loop
             ' From here on m_Proc is whatever process the name lookup finds, not the handle
             ' returned by Process.Start.
             CheckProc()
