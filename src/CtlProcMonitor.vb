@@ -91,6 +91,7 @@ Public Class CtlProcMonitor
             ' returned by Process.Start.
             CheckProc()
             With m_Proc
+                .PriorityClass = GetPriorityFromLong(m_ProcessPriority)
 
                 ' A positive delay samples the working set every m_StartUpDelay seconds until two
                 ' samples match or the process exits. With a delay of 10 and memory that grows for

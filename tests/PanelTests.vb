@@ -74,6 +74,14 @@ Public Class PanelTests
     End Sub
 
     <Fact>
+    Public Sub StartGivesTheProcessTheStoredPriority()
+        Dim Panel As CtlProcMonitor = NewPanel("LoginServer")
+        Panel.SetPriority(3)
+        Panel.StartProc()
+        Assert.Equal(ProcessPriorityClass.High, Process.GetProcessesByName("LoginServer")(0).PriorityClass)
+    End Sub
+
+    <Fact>
     Public Sub StartupDelayWaitsAsItsSignSays()
         For Each Delay As Long In {-2, 0, 1}
             Dim Panel As CtlProcMonitor = NewPanel("LoginServer", Delay)
