@@ -211,7 +211,8 @@ Public Class CtlProcMonitor
     ''' <summary>
     ''' An exit only counts a crash and sets the restart flag; the caller must read GetHasToRestart
     ''' and start the process. A process ended through DoKill is not counted, because DoKill's
-    ''' CheckProc leaves m_Proc empty when no other process of that name is running.
+    ''' CheckProc leaves m_Proc empty when no other process of that name is running. A hang found
+    ''' with Restart if no Responding kills the process and sets the restart flag too.
     ''' </summary>
     Public Function DoRefresh()
         Dim TrueS As Boolean = True
@@ -231,6 +232,7 @@ Public Class CtlProcMonitor
                     If m_bLoaded = TrueS And chkResponding.Checked = TrueS Then
                         If Not IsResponding() Then
                             DoKill()
+                            m_bHasToRestart = True
                             Exit Function
                         End If
                     End If

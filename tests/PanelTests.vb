@@ -82,6 +82,22 @@ Public Class PanelTests
     End Sub
 
     <Fact>
+    Public Sub TheTenthCheckOfAHungProcessKillsItAndAsksForRestart()
+        ' Under Mono every process reads as not responding.
+        Dim Panel As CtlProcMonitor = NewPanel("LoginServer")
+        Panel.SetRestartIfNoResponding(True)
+        Panel.StartProc()
+        For i As Integer = 1 To 9
+            Panel.DoRefresh()
+        Next
+        Assert.True(PidOf("LoginServer") > 0)
+        Assert.False(Panel.GetHasToRestart())
+        Panel.DoRefresh()
+        Assert.Empty(Process.GetProcessesByName("LoginServer"))
+        Assert.True(Panel.GetHasToRestart())
+    End Sub
+
+    <Fact>
     Public Sub StartupDelayWaitsAsItsSignSays()
         For Each Delay As Long In {-2, 0, 1}
             Dim Panel As CtlProcMonitor = NewPanel("LoginServer", Delay)
