@@ -70,6 +70,7 @@ Public Class CtlProcMonitor
         CheckProc()
         If m_Proc Is Nothing AndAlso m_FI.Exists Then
             Dim OrigMemSize As Long
+            Dim Waited As Integer = 0
 
             m_ProcSInfo = New ProcessStartInfo(m_FI.FullName)
             With m_ProcSInfo
@@ -83,23 +84,26 @@ Public Class CtlProcMonitor
                 End If
             End With
             m_Proc = Process.Start(m_ProcSInfo)
-            ' Under Mono the new process takes its file's name only once it has exec'd: wait for it.
-            Do Until m_Proc.HasExited OrElse Process.GetProcessesByName(m_ProcName).Length > 0
+            ' Under Mono the new process takes its file's name only once it has exec'd: wait for it,
+            ' for at most a second, as a program that runs under another name never takes it.
+            Do Until m_Proc.HasExited OrElse Process.GetProcessesByName(m_ProcName).Length > 0 OrElse Waited = 100
                 Thread.Sleep(10)
+                Waited += 1
             Loop
             ' From here on m_Proc is whatever process the name lookup finds, not the handle
-            ' returned by Process.Start.
+            ' returned by Process.Start, and Nothing when it finds none.
             CheckProc()
             With m_Proc
-                .PriorityClass = GetPriorityFromLong(m_ProcessPriority)
+                If Valid() Then .PriorityClass = GetPriorityFromLong(m_ProcessPriority)
 
                 ' A positive delay samples the working set every m_StartUpDelay seconds until two
                 ' samples match or the process exits. With a delay of 10 and memory that grows for
                 ' three samples and then holds, this waits about 40 seconds. A negative delay
                 ' waits its absolute value once, and zero does not wait. All of this sleeps on the
-                ' caller's thread, which is the UI thread when Start is clicked.
+                ' caller's thread, which is the UI thread when Start is clicked. A process that the
+                ' lookup did not find is not waited for.
                 Do
-                    If m_StartUpDelay > 0 Then
+                    If m_StartUpDelay > 0 AndAlso Valid() Then
                         OrigMemSize = m_Proc.WorkingSet
                         Thread.Sleep(m_StartUpDelay * 1000)
                         m_Proc.Refresh()
@@ -149,6 +153,7 @@ Public Class CtlProcMonitor
     ''' running. When several are running, the first one returned is used.
     ''' </summary>
     Private Sub CheckProc()
+        If Not m_Proc Is Nothing Then m_Proc.Dispose()
         m_Proc = Nothing
         m_bLoaded = False
 
@@ -168,6 +173,7 @@ Public Class CtlProcMonitor
                 End With
             End If
 
+            If Not Perf Is Nothing Then Perf.Dispose()
             Perf = New PerformanceCounter("Process", "% Processor Time", m_ProcName)
         End If
     End Sub
@@ -275,18 +281,19 @@ Public Class CtlProcMonitor
 
     End Function
     ''' <summary>
-    ''' Returns 1 to 4 to match the trackbar's range. Any other class returns the default 0.
+    ''' Returns 1 to 4 to match the trackbar's range: Below Normal shares Idle's 1 and Above Normal
+    ''' High's 3. Without a process it returns the default 0.
     ''' </summary>
     Public Function GetPriority() As Long
         If Valid() = True Then
 
 
             Select Case m_Proc.PriorityClass
-                Case ProcessPriorityClass.Idle
+                Case ProcessPriorityClass.Idle, ProcessPriorityClass.BelowNormal
                     Return 1
                 Case ProcessPriorityClass.Normal
                     Return 2
-                Case ProcessPriorityClass.High
+                Case ProcessPriorityClass.High, ProcessPriorityClass.AboveNormal
                     Return 3
                 Case ProcessPriorityClass.RealTime
                     Return 4

@@ -30,59 +30,59 @@ Partial Public Class frmL2Proc
         ' 4 per column.
         xProcsPerRow = Math.Floor((Screen.FromHandle(Me.Handle).Bounds.Height - xNonScrollingArea) / xHeightFixed)
 
-        Dim sr As New IO.StreamReader(New IO.FileStream(Application.StartupPath & "\L2ProcMonitor.ini", IO.FileMode.Open))
-        Dim Line As String
-        Dim Items() As String
+        Using sr As New IO.StreamReader(New IO.FileStream(Application.StartupPath & "\L2ProcMonitor.ini", IO.FileMode.Open))
+            Dim Line As String
+            Dim Items() As String
 
-        While sr.Peek() <> -1
-            Line = sr.ReadLine.Trim
-            If Line.Length > 0 And Not Line.StartsWith("//") Then
+            While sr.Peek() <> -1
+                Line = sr.ReadLine.Trim
+                If Line.Length > 0 And Not Line.StartsWith("//") Then
 
-                ' Fields are process, working dir, arguments, startup commands, priority,
-                ' affinity, restart on crash, restart if not responding, startup delay. Blank ones
-                ' keep defaults, and a bad number or boolean throws.
-                Items = Line.Split(";")
-                CTMonitor = New CtlProcMonitor
-                With CTMonitor
-                    .Top = xTopFixed
-                    .Left = xLeftFixed
-                    .Width = 315
-                    .Height = xHeightFixed
-                    .Visible = True
-                End With
+                    ' Fields are process, working dir, arguments, startup commands, priority,
+                    ' affinity, restart on crash, restart if not responding, startup delay. Blank ones
+                    ' keep defaults, and a bad number or boolean throws.
+                    Items = Line.Split(";")
+                    CTMonitor = New CtlProcMonitor
+                    With CTMonitor
+                        .Top = xTopFixed
+                        .Left = xLeftFixed
+                        .Width = 315
+                        .Height = xHeightFixed
+                        .Visible = True
+                    End With
 
-                xProcsAddedInThisRow = xProcsAddedInThisRow + 1
-                ' After a full column, the next panel starts at the top of a new column 325 pixels
-                ' to the right.
-                If xProcsAddedInThisRow = xProcsPerRow Then
-                    xProcsAddedInThisRow = 0
-                    xLeftFixed = xLeftFixed + CTMonitor.Width + 10
-                    xTopFixed = 10
-                Else
-                    xTopFixed = xTopFixed + xHeightFixed + 10
+                    xProcsAddedInThisRow = xProcsAddedInThisRow + 1
+                    ' After a full column, the next panel starts at the top of a new column 325 pixels
+                    ' to the right.
+                    If xProcsAddedInThisRow = xProcsPerRow Then
+                        xProcsAddedInThisRow = 0
+                        xLeftFixed = xLeftFixed + CTMonitor.Width + 10
+                        xTopFixed = 10
+                    Else
+                        xTopFixed = xTopFixed + xHeightFixed + 10
+                    End If
+
+                    Me.Controls.Add(CTMonitor)
+                    Procs.Add(CTMonitor)
+                    With CTMonitor
+                        If Items.Length >= 1 AndAlso Items(0).Trim.Length > 0 Then .SetProcess(Items(0))
+                        If Items.Length >= 2 AndAlso Items(1).Trim.Length > 0 Then .SetWorkingDir(Items(1))
+                        If Items.Length >= 3 AndAlso Items(2).Trim.Length > 0 Then .SetArguments(Items(2))
+                        If Items.Length >= 4 AndAlso Items(3).Trim.Length > 0 Then .SetStartupCommands(Items(3))
+                        If Items.Length >= 5 AndAlso Items(4).Trim.Length > 0 Then .SetPriority(CLng(Items(4)))
+                        If Items.Length >= 6 AndAlso Items(5).Trim.Length > 0 Then .SetAffinity(CLng(Items(5)))
+                        If Items.Length >= 7 AndAlso Items(6).Trim.Length > 0 Then .SetRestartOnCrash(CBool(Items(6)))
+                        If Items.Length >= 8 AndAlso Items(7).Trim.Length > 0 Then .SetRestartIfNoResponding(CBool(Items(7)))
+                        If Items.Length >= 9 AndAlso Items(8).Trim.Length > 0 Then .SetStartUpDelay(CLng(Items(8)))
+                        .StartProc()
+                    End With
+                    CTMonitor.Refresh()
+                    L2ProcMain.DoEvents()
+
                 End If
+            End While
 
-                Me.Controls.Add(CTMonitor)
-                Procs.Add(CTMonitor)
-                With CTMonitor
-                    If Items.Length >= 1 AndAlso Items(0).Trim.Length > 0 Then .SetProcess(Items(0))
-                    If Items.Length >= 2 AndAlso Items(1).Trim.Length > 0 Then .SetWorkingDir(Items(1))
-                    If Items.Length >= 3 AndAlso Items(2).Trim.Length > 0 Then .SetArguments(Items(2))
-                    If Items.Length >= 4 AndAlso Items(3).Trim.Length > 0 Then .SetStartupCommands(Items(3))
-                    If Items.Length >= 5 AndAlso Items(4).Trim.Length > 0 Then .SetPriority(CLng(Items(4)))
-                    If Items.Length >= 6 AndAlso Items(5).Trim.Length > 0 Then .SetAffinity(CLng(Items(5)))
-                    If Items.Length >= 7 AndAlso Items(6).Trim.Length > 0 Then .SetRestartOnCrash(CBool(Items(6)))
-                    If Items.Length >= 8 AndAlso Items(7).Trim.Length > 0 Then .SetRestartIfNoResponding(CBool(Items(7)))
-                    If Items.Length >= 9 AndAlso Items(8).Trim.Length > 0 Then .SetStartUpDelay(CLng(Items(8)))
-                    .StartProc()
-                End With
-                CTMonitor.Refresh()
-                L2ProcMain.DoEvents()
-
-            End If
-        End While
-
-        sr.Close()
+        End Using
 
     End Sub
 

@@ -79,6 +79,12 @@ Public Class PanelTests
         Panel.SetPriority(3)
         Panel.StartProc()
         Assert.Equal(ProcessPriorityClass.High, Process.GetProcessesByName("LoginServer")(0).PriorityClass)
+
+        ' A class between the trackbar's steps, set from outside, shows on the next step away from
+        ' Normal.
+        Process.GetProcessesByName("LoginServer")(0).PriorityClass = ProcessPriorityClass.BelowNormal
+        Panel.DoRefresh()
+        Assert.Equal(1, CType(Panel.Controls("trkPriority"), TrackBar).Value)
     End Sub
 
     <Fact>
@@ -110,6 +116,20 @@ Public Class PanelTests
             If Delay > 0 Then Assert.InRange(Seconds, 1, 5)
             Panel.DoKill()
         Next
+
+        ' A script runs under its shell's name, so the lookup by its own name finds nothing: the
+        ' start leaves the panel without a process and does not wait for the script to end.
+        Dim Script As String = Path.Combine(Path.GetTempPath(), "Launcher.sh")
+        File.WriteAllText(Script, "#!/bin/sh" & vbLf & "sleep 5" & vbLf)
+        Process.Start("chmod", "+x " & Script).WaitForExit()
+        Dim Launcher As New CtlProcMonitor
+        Launcher.SetStartUpDelay(1)
+        Launcher.SetProcess(Script)
+        Dim Started As Stopwatch = Stopwatch.StartNew()
+        Launcher.StartProc()
+        Assert.InRange(Started.Elapsed.TotalSeconds, 0, 3)
+        Assert.False(Launcher.Valid())
+        File.Delete(Script)
     End Sub
 
 End Class
