@@ -122,9 +122,8 @@ Public Class PanelTests
         Dim Script As String = Path.Combine(Path.GetTempPath(), "Launcher.sh")
         File.WriteAllText(Script, "#!/bin/sh" & vbLf & "sleep 5" & vbLf)
         Process.Start("chmod", "+x " & Script).WaitForExit()
-        Dim Launcher As New CtlProcMonitor
-        Launcher.SetStartUpDelay(1)
-        Launcher.SetProcess(Script)
+        ' Script is a full path, which Path.Combine in NewPanel keeps as it is.
+        Dim Launcher As CtlProcMonitor = NewPanel(Script, 1)
         Dim Started As Stopwatch = Stopwatch.StartNew()
         Launcher.StartProc()
         Assert.InRange(Started.Elapsed.TotalSeconds, 0, 3)
