@@ -221,21 +221,19 @@ Public Class CtlProcMonitor
     ''' with Restart if no Responding kills the process and sets the restart flag too.
     ''' </summary>
     Public Function DoRefresh()
-        Dim TrueS As Boolean = True
-
         If Not m_Proc Is Nothing Then
             With m_Proc
                 If .HasExited Then
                     m_CrashedCount += 1
                     CheckProc()
-                    If chkRestart.Checked = TrueS Then
+                    If chkRestart.Checked Then
                         m_bHasToRestart = True
                     End If
                     Exit Function
                 Else
                     .Refresh()
 
-                    If m_bLoaded = TrueS And chkResponding.Checked = TrueS Then
+                    If m_bLoaded And chkResponding.Checked Then
                         If Not IsResponding() Then
                             DoKill()
                             m_bHasToRestart = True
