@@ -15,8 +15,8 @@ Partial Public Class frmL2Proc
     Sub LoadProcs()
 
         Dim CTMonitor As CtlProcMonitor
-        Dim xProcsPerRow As Long
-        Dim xProcsAddedInThisRow As Long
+        Dim xProcsPerColumn As Long
+        Dim xProcsAddedInThisColumn As Long
         Dim xNonScrollingArea As Long
         Dim xTopFixed, xLeftFixed As Long
         Dim xHeightFixed As Long
@@ -25,10 +25,10 @@ Partial Public Class frmL2Proc
         xNonScrollingArea = 100
         xTopFixed = 10
         xLeftFixed = 10
-        xProcsAddedInThisRow = 0
+        xProcsAddedInThisColumn = 0
         ' Panels stack down the screen: a 1024-pixel-high screen gives Floor((1024 - 100) / 186) =
         ' 4 per column.
-        xProcsPerRow = Math.Floor((Screen.FromHandle(Me.Handle).Bounds.Height - xNonScrollingArea) / xHeightFixed)
+        xProcsPerColumn = Math.Floor((Screen.FromHandle(Me.Handle).Bounds.Height - xNonScrollingArea) / xHeightFixed)
 
         Using sr As New IO.StreamReader(New IO.FileStream(Application.StartupPath & "\L2ProcMonitor.ini", IO.FileMode.Open))
             Dim Line As String
@@ -51,11 +51,11 @@ Partial Public Class frmL2Proc
                         .Visible = True
                     End With
 
-                    xProcsAddedInThisRow = xProcsAddedInThisRow + 1
+                    xProcsAddedInThisColumn = xProcsAddedInThisColumn + 1
                     ' After a full column, the next panel starts at the top of a new column 325 pixels
                     ' to the right.
-                    If xProcsAddedInThisRow = xProcsPerRow Then
-                        xProcsAddedInThisRow = 0
+                    If xProcsAddedInThisColumn = xProcsPerColumn Then
+                        xProcsAddedInThisColumn = 0
                         xLeftFixed = xLeftFixed + CTMonitor.Width + 10
                         xTopFixed = 10
                     Else
